@@ -1,0 +1,100 @@
+Imports System.Data.OleDb
+Public Class frmSite
+
+    Dim msModuleName As String = "frmSite"
+    Dim mbOK As Boolean = False
+
+    ''' <summary>
+    ''' Open the Edit or Insert Form
+    ''' </summary>
+    Public Function LoadTheForm(ByRef ID As String, ByRef CallingForm As Form) As Boolean
+        LoadTheForm = False
+        Try
+            ' lblID carries the ID to cmdSave_Click. A non-numeric ID makes CLng throw, so the
+            ' dialog never opens and False is returned.
+            lblID.Text = ID
+            ' Cleared first so an ID with no matching row opens blank.
+            txtIpAddress.Text = ""
+            txtSiteName.Text = ""
+
+            ' Result ignored; LoadTheRecord handles its own errors.
+            If LoadTheRecord(CLng(ID)) Then
+            End If
+
+            Me.ShowDialog(CallingForm)
+
+            LoadTheForm = mbOK
+        Catch ex As Exception
+            WriteToErrorLog(msModuleName, "LoadTheForm", ex.Message, Erl())
+        End Try
+    End Function
+    Private Sub frmSite_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+    End Sub
+    ''' <summary>
+    ''' Load the data into the controls
+    ''' </summary>
+    Public Function LoadTheRecord(ByVal ID As Long) As Boolean
+        LoadTheRecord = False
+
+        Dim oleDbCmd As New OleDbCommand
+        Dim oleDbResults As OleDbDataReader
+
+        Try
+
+            Dim sql = ""
+            sql += " SELECT *  "
+            sql += " FROM tblSites   "
+            sql += " WHERE ID = " & CStr(ID) & "; "
+
+            oleDbCmd = New OleDbCommand(sql, db)
+            oleDbResults = oleDbCmd.ExecuteReader
+            Dim Count = 0
+
+            If oleDbResults.HasRows Then
+                ' If several rows match, the last one read fills the fields.
+                While oleDbResults.Read
+                    txtSiteName.Text = oleDbResults("SiteName").ToString
+                    txtIpAddress.Text = oleDbResults("IpAddress").ToString
+                End While
+            End If
+            ' True even when no row matched; False only on an exception.
+            LoadTheRecord = True
+        Catch ex As Exception
+            Debug.Print(ex.Message)
+
+        Finally
+            oleDbCmd.Dispose()
+            oleDbCmd = Nothing
+            oleDbResults = Nothing
+        End Try
+
+    End Function
+
+    Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
+        Me.Close()
+    End Sub
+
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click
+
+        Try
+
+            Dim o As Site_Structure
+            o = New Site_Structure
+            o.ID = CLng(lblID.Text)
+            o.SiteName = txtSiteName.Text
+            o.IpAddress = txtIpAddress.Text
+
+            ' On failure the dialog stays open for retry and mbOK stays False.
+            If InsertOrUpdateSite(o) Then
+                mbOK = True
+                Me.Close()
+            End If
+
+        Catch ex As Exception
+            WriteToErrorLog(msModuleName, "cmdSave_Click", ex.Message, Erl())
+        End Try
+    End Sub
+
+
+End Class
