@@ -7,20 +7,6 @@ Public Class Downloader_class
     Dim moProgressbar
     Dim moStatusLabel
 
-    Private Sub Wait(WaitInSeconds As Integer)
-        Try
-            Dim startTime = New Stopwatch
-            startTime.Start()
-            While startTime.ElapsedMilliseconds < WaitInSeconds * 1000
-                Application.DoEvents()
-            End While
-            startTime.Stop()
-
-        Catch ex As Exception
-
-        End Try
-
-    End Sub
     Private Function SetStatus(ByVal sText As String,
                       Optional ByVal cBackColor As System.Drawing.Color = Nothing) As Boolean
         SetStatus = False

@@ -266,7 +266,8 @@ Public Class frmCallReport
                     End If
                 Next
 
-                For Each lvi1 As ListViewItem In lstCalls.Items
+                ' Runs over a copy: removing rows while running over the list itself skips the row after each one removed.
+                For Each lvi1 As ListViewItem In lstCalls.Items.Cast(Of ListViewItem).ToArray()
                     Dim sCall As String = lvi1.SubItems(ListCol.Log_).Text
                     If IsItInMyList(sCall, mylist) Then
                         ' Do nothing
@@ -477,7 +478,7 @@ Public Class frmCallReport
         ' after the combo is refilled. The value is 0 when nothing was selected.
         Dim lID As Long = 0
         If cboSite.SelectedIndex >= 0 Then lID = cboSite.SelectedItem.value
-        If frmSites.LoadTheForm(lID, Me) Then
+        If frmSite.LoadTheForm(lID, Me) Then
             LoadTheList()
         End If
 

@@ -90,17 +90,35 @@ Module modDatabases
 
             '-------------------------- tblTypes
             sTableName = "tblTypes"
-            CreateAccessTable(sTableName)
+            Dim bNewTypes As Boolean = CreateAccessTable(sTableName)
 
             AddColumnToTable(sTableName, "Identifier", AccessDataType_e.TEXT_e, "(50)")
             AddColumnToTable(sTableName, "Description", AccessDataType_e.TEXT_e, "(50)")
+            ' Filled once, when the table is made. LoadTheList shows a call only when its codes are here.
+            If bNewTypes Then
+                AddLookupRow(sTableName, "I", "Inbound")
+                AddLookupRow(sTableName, "O", "Outbound")
+                AddLookupRow(sTableName, "A", "Abandoned")
+                AddLookupRow(sTableName, "T", "Transfer")
+                AddLookupRow(sTableName, "B", "Bridged")
+                AddLookupRow(sTableName, "X", "Blocked")
+            End If
 
             '-------------------------- tblConnections
             sTableName = "tblConnections"
-            CreateAccessTable(sTableName)
+            Dim bNewConnections As Boolean = CreateAccessTable(sTableName)
 
             AddColumnToTable(sTableName, "Identifier", AccessDataType_e.TEXT_e, "(50)")
             AddColumnToTable(sTableName, "Description", AccessDataType_e.TEXT_e, "(50)")
+            ' Filled once, when the table is made. LoadTheList shows a call only when its codes are here.
+            If bNewConnections Then
+                AddLookupRow(sTableName, "E", "Extension")
+                AddLookupRow(sTableName, "A", "Auto Attendant")
+                AddLookupRow(sTableName, "R", "Ringing")
+                AddLookupRow(sTableName, "Q", "Queued")
+                AddLookupRow(sTableName, "M", "Voicemail")
+                AddLookupRow(sTableName, "C", "Forwarded Out")
+            End If
 
             '-------------------------- tblCalls
             sTableName = "tblCalls"
@@ -134,6 +152,22 @@ Module modDatabases
         End Try
 
 
+    End Function
+    ''' <summary>
+    ''' Adds a phone system code and its description to a lookup table, tblTypes or tblConnections.
+    ''' </summary>
+    Public Function AddLookupRow(sTableName As String, sIdentifier As String, sDescription As String) As Boolean
+        AddLookupRow = False
+        Try
+            Using MyCommand As New OleDbCommand(" INSERT INTO " & sTableName & " ([Identifier], [Description]) VALUES (@Identifier, @Description) ", db)
+                MyCommand.Parameters.AddWithValue("@Identifier", sIdentifier)
+                MyCommand.Parameters.AddWithValue("@Description", sDescription)
+                MyCommand.ExecuteNonQuery()
+                AddLookupRow = True
+            End Using
+        Catch ex As Exception
+            WriteToErrorLog(msModuleName, "AddLookupRow", ex.Message, Erl())
+        End Try
     End Function
     ''' <summary>
     ''' Moves a column's data to a new column in three steps: add the new column, copy the values,

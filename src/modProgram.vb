@@ -69,6 +69,20 @@ Module modProgram
         Return bRes
     End Function
 
+    Public Sub Wait(WaitInSeconds As Integer)
+        Try
+            Dim startTime = New Stopwatch
+            startTime.Start()
+            While startTime.ElapsedMilliseconds < WaitInSeconds * 1000
+                Application.DoEvents()
+            End While
+            startTime.Stop()
+
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
     Public Sub MouseWait(ByRef MyForm As Form)
         MyForm.Cursor = Cursors.WaitCursor
     End Sub
@@ -87,6 +101,71 @@ Module modProgram
             WriteToErrorLog(msModuleName, "ConfirmDeletion", ex.Message, Erl)
         End Try
         Return bRes
+    End Function
+
+    ''' <summary>
+    ''' The settings file sits beside the executable and is named after the assembly, as the logs are.
+    ''' </summary>
+    Public gsIniFile As String = My.Application.Info.DirectoryPath & "\" & My.Application.Info.AssemblyName & ".ini"
+
+    ''' <summary>
+    ''' Reads sKey from [sGroup], ignoring case. A missing file, group or key gives sDefault.
+    ''' </summary>
+    Public Function ReadIni(ByVal sGroup As String, ByVal sKey As String, ByVal sDefault As String) As String
+        If Not IO.File.Exists(gsIniFile) Then Return sDefault
+        Dim sSection As String = ""
+        For Each sLine As String In IO.File.ReadAllLines(gsIniFile)
+            If sLine.Trim.StartsWith("[") Then
+                sSection = sLine.Trim.Trim("["c, "]"c)
+            ElseIf IniSame(sSection, sGroup) And IniSame(IniKey(sLine), sKey) Then
+                Return sLine.Substring(sLine.IndexOf("=") + 1).Trim
+            End If
+        Next
+        Return sDefault
+    End Function
+
+    ''' <summary>
+    ''' Sets sKey in [sGroup] to sValue, adding the group or the key when missing.
+    ''' </summary>
+    Public Sub writeIni(ByVal sGroup As String, ByVal sKey As String, ByVal sValue As String)
+        Dim lines As New List(Of String)
+        If IO.File.Exists(gsIniFile) Then lines.AddRange(IO.File.ReadAllLines(gsIniFile))
+        Dim i As Integer = lines.FindIndex(Function(s) IniSame(s.Trim, "[" & sGroup & "]")) + 1
+        If i = 0 Then
+            lines.Add("[" & sGroup & "]")
+            i = lines.Count
+        End If
+        While i < lines.Count AndAlso Not lines(i).Trim.StartsWith("[")
+            If IniSame(IniKey(lines(i)), sKey) Then Exit While
+            i += 1
+        End While
+        If i < lines.Count AndAlso Not lines(i).Trim.StartsWith("[") Then lines.RemoveAt(i)
+        lines.Insert(i, sKey & "=" & sValue)
+        IO.File.WriteAllLines(gsIniFile, lines)
+    End Sub
+
+    Private Function IniKey(ByVal sLine As String) As String
+        If sLine.Contains("=") Then Return sLine.Substring(0, sLine.IndexOf("=")).Trim
+        Return Nothing
+    End Function
+
+    Private Function IniSame(ByVal sA As String, ByVal sB As String) As Boolean
+        Return String.Equals(sA, sB, StringComparison.OrdinalIgnoreCase)
+    End Function
+
+    ''' <summary>
+    ''' Keeps the window alive until the browser's DocumentCompleted has set its Tag to a URL holding
+    ''' sUrlPart, and returns True then. Returns False once iSeconds have passed, showing
+    ''' sTimeoutMessage first when bShowTimeoutMessage is True.
+    ''' </summary>
+    Public Function WaitForPageToComplete(ByVal MyBrowser As WebBrowser, ByVal sUrlPart As String, ByVal bShowTimeoutMessage As Boolean, ByVal iSeconds As Integer, ByVal sTimeoutMessage As String) As Boolean
+        Dim startTime = Stopwatch.StartNew
+        While startTime.ElapsedMilliseconds < iSeconds * 1000
+            If (MyBrowser.Tag & "").Contains(sUrlPart) Then Return True
+            Application.DoEvents()
+        End While
+        If bShowTimeoutMessage Then MsgBox(sTimeoutMessage)
+        Return False
     End Function
 
     Public Function LoadProgramSettings() As Boolean
