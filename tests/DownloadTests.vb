@@ -59,6 +59,9 @@ Public Class DownloadTests
     Public Sub SaveImportsFromTheOfferedDayOnAndOnlyOnce()
         Dim offered As New List(Of Date)
         Click(Download, "cmdRefresh_Click")
+        WhenShown(Of frmDatePicker)(Sub(f) f.cmdCancel.PerformClick())
+        Click(Download, "cmdSave_Click")
+        Assert.Equal({"0"}, Query("SELECT COUNT(*) FROM tblCDR_IN"))
         gbImportAllDaysByDefault = False
         giNumberOfDaysToImportByDefault = 1
         WhenShown(Of frmDatePicker)(Sub(f)

@@ -15,20 +15,23 @@ Public Class StartAndSettingsTests
 
     <Fact>
     Public Sub SettingsSaveStoresThemAndLoadReadsThemBack()
-        Using dialog As New frmSettings
-            WhenShown(Of frmSettings)(Sub(f)
-                                          f.txtNumberOfDaysToDisplayAtStartup.Text = "7"
-                                          f.chkImportAllDaysByDefault.Checked = False
-                                          f.txtHowManyDaysToImportByDefault.Text = "5"
-                                          f.cmdSave.PerformClick()
-                                      End Sub)
-            Assert.True(dialog.LoadTheForm(0, Nothing))
-        End Using
+        For Each sDays As String In {"3", "7"}
+            Using dialog As New frmSettings
+                WhenShown(Of frmSettings)(Sub(f)
+                                              f.txtNumberOfDaysToDisplayAtStartup.Text = sDays
+                                              f.chkImportAllDaysByDefault.Checked = False
+                                              f.txtHowManyDaysToImportByDefault.Text = "5"
+                                              f.cmdSave.PerformClick()
+                                          End Sub)
+                Assert.True(dialog.LoadTheForm(0, Nothing))
+            End Using
+        Next
         giNumberOfDaysToDisplayAtStartup = 0 : gbImportAllDaysByDefault = True : giNumberOfDaysToImportByDefault = 0
         Assert.True(LoadProgramSettings())
         Assert.Equal(7, giNumberOfDaysToDisplayAtStartup)
         Assert.False(gbImportAllDaysByDefault)
         Assert.Equal(5, giNumberOfDaysToImportByDefault)
+        Assert.Equal(1, IO.File.ReadAllLines(gsIniFile).Count(Function(l) l.StartsWith("NumberOfDaysToDisplayAtStartup=")))
     End Sub
 
     <Fact>
