@@ -12,6 +12,8 @@ Public Class frmDatePicker
         Dim bReturn As Boolean = False
 
         Try
+            ' The form is reused, so an earlier Select must not count for this showing.
+            mbOK = False
             Me.MonthCalendar1.SelectionStart = FromDate.Date
 
             If sCaption <> "" Then Me.Text = sCaption

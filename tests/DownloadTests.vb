@@ -59,9 +59,6 @@ Public Class DownloadTests
     Public Sub SaveImportsFromTheOfferedDayOnAndOnlyOnce()
         Dim offered As New List(Of Date)
         Click(Download, "cmdRefresh_Click")
-        WhenShown(Of frmDatePicker)(Sub(f) f.cmdCancel.PerformClick())
-        Click(Download, "cmdSave_Click")
-        Assert.Equal({"0"}, Query("SELECT COUNT(*) FROM tblCDR_IN"))
         gbImportAllDaysByDefault = False
         giNumberOfDaysToImportByDefault = 1
         WhenShown(Of frmDatePicker)(Sub(f)
@@ -73,6 +70,9 @@ Public Class DownloadTests
                      Query("SELECT Log_Number, Event, Date_In, Time_In, Connection_Code, ExtensionNumber FROM tblCDR_IN ORDER BY ID"))
 
         gbImportAllDaysByDefault = True
+        WhenShown(Of frmDatePicker)(Sub(f) f.cmdCancel.PerformClick())
+        Click(Download, "cmdSave_Click")
+        Assert.Equal({"2"}, Query("SELECT COUNT(*) FROM tblCDR_IN"))
         For i As Integer = 1 To 2
             WhenShown(Of frmDatePicker)(Sub(f)
                                             offered.Add(f.MonthCalendar1.SelectionStart)
