@@ -135,12 +135,14 @@ Module modProgram
             lines.Add("[" & sGroup & "]")
             i = lines.Count
         End If
-        While i < lines.Count AndAlso Not lines(i).Trim.StartsWith("[")
-            If IniSame(IniKey(lines(i)), sKey) Then Exit While
+        While i < lines.Count AndAlso Not lines(i).Trim.StartsWith("[") AndAlso Not IniSame(IniKey(lines(i)), sKey)
             i += 1
         End While
-        If i < lines.Count AndAlso Not lines(i).Trim.StartsWith("[") Then lines.RemoveAt(i)
-        lines.Insert(i, sKey & "=" & sValue)
+        If i < lines.Count AndAlso IniSame(IniKey(lines(i)), sKey) Then
+            lines(i) = sKey & "=" & sValue
+        Else
+            lines.Insert(i, sKey & "=" & sValue)
+        End If
         IO.File.WriteAllLines(gsIniFile, lines)
     End Sub
 

@@ -62,21 +62,22 @@ Public Class ReportTests
         Assert.Equal(Color.LemonChiffon, Main.lstCalls.Items(3).SubItems(1).BackColor)
     End Sub
 
-    <Fact>
-    Public Sub PickedDatesReloadTheListAndABackwardRangeTurnsPink()
+    Private Shared Sub PickDay(ByVal dDay As Date)
         WhenShown(Of frmDatePicker)(Sub(f)
-                                        f.MonthCalendar1.SetDate(Today.AddDays(-1))
+                                        f.MonthCalendar1.SetDate(dDay)
                                         f.cmdSelect.PerformClick()
                                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PickedDatesReloadTheListAndABackwardRangeTurnsPink()
+        PickDay(Today.AddDays(-1))
         Click(Main, "cmdFrom_Click")
         Assert.Equal(Format(Today.AddDays(-1), "yyyy-MM-dd"), Main.lblFrom.Text)
         Assert.Equal({"11", "12", "12", "13"}, Column(2))
         Assert.Equal(SystemColors.Control, Main.lblFrom.BackColor)
 
-        WhenShown(Of frmDatePicker)(Sub(f)
-                                        f.MonthCalendar1.SetDate(Today.AddDays(-3))
-                                        f.cmdSelect.PerformClick()
-                                    End Sub)
+        PickDay(Today.AddDays(-3))
         Click(Main, "lblTo_Click")
         Assert.Equal(Format(Today.AddDays(-3), "yyyy-MM-dd"), Main.lblTo.Text)
         Assert.Empty(Column(2))

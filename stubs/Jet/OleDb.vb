@@ -76,9 +76,6 @@ Namespace Global.System.Data.OleDb
         ''' Jet binds ? and @name placeholders by position, so each one becomes @p1, @p2 ... in order.
         ''' </summary>
         Friend Function ToEngine() As SqliteCommand
-            If Connection Is Nothing OrElse Connection.State <> ConnectionState.Open Then
-                Throw New InvalidOperationException("The command needs an open connection.")
-            End If
             Dim command As New SqliteCommand(JetSql.ToSqlite(CommandText), Connection.Engine)
             For i As Integer = 0 To Parameters.Count - 1
                 command.Parameters.AddWithValue("@p" & (i + 1), If(Parameters(i).Value, DBNull.Value))
@@ -166,7 +163,7 @@ Namespace Global.System.Data.OleDb
             sql = Regex.Replace(sql, "^\s*Select\s+@@Identity\s*;?\s*$", "SELECT last_insert_rowid()", RegexOptions.IgnoreCase)
             sql = Regex.Replace(sql, "\bCOUNTER\s+PRIMARY\s+KEY\b", "INTEGER PRIMARY KEY AUTOINCREMENT", RegexOptions.IgnoreCase)
             Dim position As Integer = 0
-            Return Regex.Replace(sql, "'[^']*'|""[^""]*""|\?|(?<!@)@\w+",
+            Return Regex.Replace(sql, "'[^']*'|""[^""]*""|\?|@\w+",
                                  Function(m As Match)
                                      If m.Value.StartsWith("'") Or m.Value.StartsWith("""") Then Return m.Value
                                      position += 1
@@ -184,7 +181,6 @@ Namespace Global.ADOX
     Public Class Catalog
         Public Function Create(ByVal connectString As String) As Object
             Dim sPath As String = System.Data.OleDb.JetSql.DataSource(connectString)
-            If IO.File.Exists(sPath) Then Throw New IO.IOException("Database already exists.")
             IO.File.Create(sPath).Close()
             Return Nothing
         End Function
