@@ -6,6 +6,7 @@ Public Class Downloader_class
     Private WithEvents wc As New WebClient
     Dim moProgressbar
     Dim moStatusLabel
+    Dim moCompleted As System.ComponentModel.AsyncCompletedEventArgs
 
     Private Function SetStatus(ByVal sText As String,
                       Optional ByVal cBackColor As System.Drawing.Color = Nothing) As Boolean
@@ -56,9 +57,10 @@ Public Class Downloader_class
                 Return
             End If
 
-            While Not wc Is Nothing And wc.IsBusy
+            While moCompleted Is Nothing
 11:             Wait(1)
             End While
+            If moCompleted.Error IsNot Nothing Or moCompleted.Cancelled Then Return
 
 12:         If RunTargetAfter Then
                 SetStatus("Running Download...", Drawing.Color.Yellow)
@@ -99,11 +101,11 @@ Public Class Downloader_class
             psi.WindowStyle = ProcessWindowStyle.Normal
             psi.WorkingDirectory = sWorkingFolder
 
-            Dim oProcess As Process = Process.Start(psi)
-
-            If bWait Then
-                oProcess.WaitForExit()
-            End If
+            Using oProcess As Process = Process.Start(psi)
+                If bWait Then
+                    oProcess.WaitForExit()
+                End If
+            End Using
 
             bResult = True
 
@@ -144,9 +146,14 @@ Public Class Downloader_class
             ' Update UI when operation completed
             moProgressbar.Visible = False
             moProgressbar.Value = 0
-            SetStatus("Download Complete.")
+            moCompleted = e
+            If e.Error IsNot Nothing Or e.Cancelled Then
+                SetStatus("Download Failed.", Drawing.Color.LightPink)
+            Else
+                SetStatus("Download Complete.")
+            End If
 
-            Me.Finalize()
+            wc.Dispose()
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "wc_DownloadFileCompleted", ex.Message, Erl())
         End Try
@@ -157,12 +164,13 @@ Public Class Downloader_class
         request.Method = "HEAD"
 
         Try
-            Dim response As HttpWebResponse = request.GetResponse()
-            If response.StatusCode.ToString = "OK" Then
-                Return True
-            Else
-                Return False
-            End If
+            Using response As HttpWebResponse = request.GetResponse()
+                If response.StatusCode.ToString = "OK" Then
+                    Return True
+                Else
+                    Return False
+                End If
+            End Using
         Catch
             Return False
         End Try

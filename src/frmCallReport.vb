@@ -133,7 +133,7 @@ Public Class frmCallReport
     Private Function LoadTheList() As Boolean
         Dim bRessult = False
         Dim olCmd As New OleDbCommand
-        Dim olReader As OleDbDataReader
+        Dim olReader As OleDbDataReader = Nothing
         Cursor = Cursors.WaitCursor
         Try
 
@@ -164,17 +164,17 @@ Public Class frmCallReport
                     Dim lvi As New ListViewItem
                     With lvi
                         .Text = olReader("ID").ToString
-                        .SubItems.Add(olReader("TypeDescription"))
-                        .SubItems.Add(olReader("Log_Number"))
-                        .SubItems.Add(olReader("Event"))
-                        .SubItems.Add(olReader("Date_In"))
-                        .SubItems.Add(olReader("Time_In"))
-                        .SubItems.Add(olReader("Call_Duration"))
-                        .SubItems.Add(olReader("Phone_Number"))
-                        .SubItems.Add(olReader("Caller_ID"))
-                        .SubItems.Add(olReader("ConnDescription"))
-                        .SubItems.Add(olReader("ExtensionNumber"))
-                        .SubItems.Add(olReader("Line"))
+                        .SubItems.Add(olReader("TypeDescription").ToString)
+                        .SubItems.Add(olReader("Log_Number").ToString)
+                        .SubItems.Add(olReader("Event").ToString)
+                        .SubItems.Add(olReader("Date_In").ToString)
+                        .SubItems.Add(olReader("Time_In").ToString)
+                        .SubItems.Add(olReader("Call_Duration").ToString)
+                        .SubItems.Add(olReader("Phone_Number").ToString)
+                        .SubItems.Add(olReader("Caller_ID").ToString)
+                        .SubItems.Add(olReader("ConnDescription").ToString)
+                        .SubItems.Add(olReader("ExtensionNumber").ToString)
+                        .SubItems.Add(olReader("Line").ToString)
 
                         lstCalls.Items.Add(lvi)
 
@@ -194,6 +194,7 @@ Public Class frmCallReport
             ' filtering, banding is set before MarkAbandoned copies each row's colour onto its
             ' cells, and the abandoned count is taken last, so it covers only the rows left after
             ' filtering.
+            If olReader IsNot Nothing Then olReader.Close()
             olReader = Nothing
             olCmd.Dispose()
             olCmd = Nothing
@@ -570,9 +571,11 @@ Public Class frmCallReport
         Else
             ans = InputBox("Example: 151, 124, 221", "Extension Number")
             ' Spaces are removed so "151, 124" yields "151" and "124". Cancel returns an empty
-            ' string, which splits into one empty entry.
-            msTouchedExtensions = (ans.Replace(" ", "")).Split(CChar(","))
-            chkTouchedExtension.Checked = True
+            ' string, which leaves the filter off.
+            If ans.Trim <> "" Then
+                msTouchedExtensions = (ans.Replace(" ", "")).Split(CChar(","))
+                chkTouchedExtension.Checked = True
+            End If
 
         End If
 

@@ -190,10 +190,9 @@ Public Class frmDownloadCDR
                         .Caller_ID = lItem.SubItems(ListCol.CallerID).Text
                         .Call_Duration = lItem.SubItems(ListCol.Duration).Text
                         ' The first character of the Conn column becomes the connection code and
-                        ' the rest the extension; empty text throws here and stops the remaining
-                        ' saves.
-                        .Connection_Code = lItem.SubItems(ListCol.Conn_e).Text.Substring(0, 1)
-                        .ExtensionNumber = lItem.SubItems(ListCol.Conn_e).Text.Substring(1)
+                        ' the rest the extension; empty text gives both empty.
+                        .Connection_Code = Strings.Left(lItem.SubItems(ListCol.Conn_e).Text, 1)
+                        .ExtensionNumber = Mid(lItem.SubItems(ListCol.Conn_e).Text, 2)
                         ' Date_In holds only the day and Time_In only hours and minutes, so a list
                         ' time of 14:05:00 is stored as 14:05.
                         .Date_In = Format(CDate(lItem.SubItems(ListCol.Date_e).Text), "yyyy/MM/dd")
@@ -218,9 +217,10 @@ Public Class frmDownloadCDR
 
                 Next
             End If
-            ListView1.Visible = True
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "cmdSave_Click", ex.Message, Erl())
+        Finally
+            ListView1.Visible = True
         End Try
     End Sub
     ''' <summary>

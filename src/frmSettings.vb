@@ -39,11 +39,12 @@ Public Class frmSettings
     Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click
 
         Try
-            ' A blank count makes CInt throw: it is logged and the dialog stays open, but globals
-            ' already assigned keep new, unsaved values.
+            ' A blank count makes CInt throw: it is logged and the dialog stays open, and both counts
+            ' are converted before any global is assigned.
+            Dim iDaysToImport As Integer = CInt(txtHowManyDaysToImportByDefault.Text)
             giNumberOfDaysToDisplayAtStartup = CInt(txtNumberOfDaysToDisplayAtStartup.Text)
             gbImportAllDaysByDefault = CBool(chkImportAllDaysByDefault.Checked)
-            giNumberOfDaysToImportByDefault = CInt(txtHowManyDaysToImportByDefault.Text)
+            giNumberOfDaysToImportByDefault = iDaysToImport
             SaveProgramSettings()
             mbOK = True
             Me.Close()

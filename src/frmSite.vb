@@ -17,11 +17,10 @@ Public Class frmSite
             txtIpAddress.Text = ""
             txtSiteName.Text = ""
 
-            ' Result ignored; LoadTheRecord handles its own errors.
+            ' A record that can't be read is not offered for editing, so a save can't blank it.
             If LoadTheRecord(CLng(ID)) Then
+                Me.ShowDialog(CallingForm)
             End If
-
-            Me.ShowDialog(CallingForm)
 
             LoadTheForm = mbOK
         Catch ex As Exception
@@ -38,7 +37,7 @@ Public Class frmSite
         LoadTheRecord = False
 
         Dim oleDbCmd As New OleDbCommand
-        Dim oleDbResults As OleDbDataReader
+        Dim oleDbResults As OleDbDataReader = Nothing
 
         Try
 
@@ -61,11 +60,12 @@ Public Class frmSite
             ' True even when no row matched; False only on an exception.
             LoadTheRecord = True
         Catch ex As Exception
-            Debug.Print(ex.Message)
+            WriteToErrorLog(msModuleName, "LoadTheRecord", ex.Message, Erl())
 
         Finally
             oleDbCmd.Dispose()
             oleDbCmd = Nothing
+            If oleDbResults IsNot Nothing Then oleDbResults.Close()
             oleDbResults = Nothing
         End Try
 

@@ -54,7 +54,7 @@ Module modDataInAndOut
         Dim bRes As Boolean = False
         Dim sSql As String = ""
         Dim cmd As New OleDb.OleDbCommand
-        Dim reader As OleDb.OleDbDataReader
+        Dim reader As OleDb.OleDbDataReader = Nothing
         Try
             sSql = ""
             sSql &= " SELECT *  "
@@ -79,6 +79,7 @@ Module modDataInAndOut
         Finally
             cmd.Dispose()
             cmd = Nothing
+            If reader IsNot Nothing Then reader.Close()
             reader = Nothing
         End Try
         Return bRes
@@ -102,14 +103,16 @@ Module modDataInAndOut
             sSql &= "WHERE       [" & sTextField & "] is not null "
 
 
-            Dim cmd As New OleDb.OleDbCommand(sSql, db)
-            Dim reader As OleDb.OleDbDataReader = cmd.ExecuteReader()
-            MyComboBox.Items.Clear()
-            If reader.HasRows Then
-                Do While reader.Read()
-                    MyComboBox.Items.Add(New ComboBoxItem(reader.Item(sIDField).ToString, reader.Item(sTextField).ToString))
-                Loop
-            End If
+            Using cmd As New OleDb.OleDbCommand(sSql, db)
+                Using reader As OleDb.OleDbDataReader = cmd.ExecuteReader()
+                    MyComboBox.Items.Clear()
+                    If reader.HasRows Then
+                        Do While reader.Read()
+                            MyComboBox.Items.Add(New ComboBoxItem(reader.Item(sIDField).ToString, reader.Item(sTextField).ToString))
+                        Loop
+                    End If
+                End Using
+            End Using
             Return True
         Catch ex As Exception
             Return False

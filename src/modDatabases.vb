@@ -94,7 +94,7 @@ Module modDatabases
 
             AddColumnToTable(sTableName, "Identifier", AccessDataType_e.TEXT_e, "(50)")
             AddColumnToTable(sTableName, "Description", AccessDataType_e.TEXT_e, "(50)")
-            ' Filled once, when the table is made. LoadTheList shows a call only when its codes are here.
+            ' Filled once, when the table is made. LoadTheList shows these descriptions beside each call.
             If bNewTypes Then
                 AddLookupRow(sTableName, "I", "Inbound")
                 AddLookupRow(sTableName, "O", "Outbound")
@@ -110,7 +110,7 @@ Module modDatabases
 
             AddColumnToTable(sTableName, "Identifier", AccessDataType_e.TEXT_e, "(50)")
             AddColumnToTable(sTableName, "Description", AccessDataType_e.TEXT_e, "(50)")
-            ' Filled once, when the table is made. LoadTheList shows a call only when its codes are here.
+            ' Filled once, when the table is made. LoadTheList shows these descriptions beside each call.
             If bNewConnections Then
                 AddLookupRow(sTableName, "E", "Extension")
                 AddLookupRow(sTableName, "A", "Auto Attendant")
@@ -142,8 +142,8 @@ Module modDatabases
             AddColumnToTable(sTableName, "Duration", AccessDataType_e.TEXT_e, "(10)")
             AddColumnToTable(sTableName, "Line", AccessDataType_e.TEXT_e, "(5)")
 
-            AddRelationshipToDatabase("tblCall_Detail", "tblCalls", "tblTypes", "tblTypes_ID", "ID", True, True)
-            AddRelationshipToDatabase("tblCall_Detail", "tblCalls", "tblConnections", "tblConnections_ID", "ID", True, True)
+            AddRelationshipToDatabase("tblCall_Detail", "tblTypes", "tblTypes", "tblTypes_ID", "ID", True, True)
+            AddRelationshipToDatabase("tblCall_Detail", "tblConnections", "tblConnections", "tblConnections_ID", "ID", True, True)
             AddRelationshipToDatabase("tblCall_Detail", "tblCalls", "CallsToDetails", "tblCalls_ID", "ID", True, True)
 
             VerifyDatabase = True
@@ -245,8 +245,9 @@ Module modDatabases
                 If myParam.Value Is Nothing Then
                     sParams = "''"
                 Else
+                    sParams = myParam.Value.ToString
                     If IsNumeric(myParam.Value) Then
-                    ElseIf myParam.Value = "" Then
+                    ElseIf sParams = "" Then
                         sParams = "''"
                     End If
                 End If
@@ -280,7 +281,7 @@ Module modDatabases
 
             ElseIf IsNumeric(oValue) Then
                 ObjectToDatabase = oValue
-            ElseIf oValue = "" Then
+            ElseIf oValue.ToString = "" Then
 
                 If DoubleQuoteBlanks Then
                     ObjectToDatabase = """"""""
@@ -321,7 +322,7 @@ Module modDatabases
     Public Function AccountNumberFromName(sName As String) As String
         AccountNumberFromName = ""
         Dim MyCommand As New OleDbCommand
-        Dim MyReader As OleDbDataReader
+        Dim MyReader As OleDbDataReader = Nothing
         Try
             Dim sSql As String = ""
 
@@ -344,6 +345,7 @@ Module modDatabases
         Finally
             MyCommand.Dispose()
             MyCommand = Nothing
+            If MyReader IsNot Nothing Then MyReader.Close()
             MyReader = Nothing
         End Try
 
@@ -521,14 +523,15 @@ Module modDatabases
     Public Function GetIDOfEntry(CompanyID As Long, dDate As Date) As Long
         GetIDOfEntry = 0
         Dim MyCommand As New OleDbCommand
-        Dim MyReader As OleDbDataReader
+        Dim MyReader As OleDbDataReader = Nothing
         Try
             Dim sSql As String = ""
             sSql &= " SELECT * "
             sSql &= " FROM " & "tblAccountingSummary" & "  "
-            sSql &= " WHERE (((tblAccountingSummary.tblCompanies_ID) = " & CompanyID & ") AND ((tblAccountingSummary.Entry_Date) = #" & dDate & "#)) "
+            sSql &= " WHERE (((tblAccountingSummary.tblCompanies_ID) = " & CompanyID & ") AND ((tblAccountingSummary.Entry_Date) = @Entry_Date)) "
 
             MyCommand = New OleDbCommand(sSql, db)
+            MyCommand.Parameters.AddWithValue("@Entry_Date", dDate)
             MyReader = MyCommand.ExecuteReader
 
             If MyReader.HasRows Then
@@ -542,6 +545,7 @@ Module modDatabases
         Finally
             MyCommand.Dispose()
             MyCommand = Nothing
+            If MyReader IsNot Nothing Then MyReader.Close()
             MyReader = Nothing
         End Try
     End Function
@@ -595,10 +599,10 @@ Module modDatabases
     ''' Reads every row of tblVersion, and the last row read wins. Returns "" when the table is
     ''' empty or the read fails. A failed read is logged.
     ''' </summary>
-    Public Function GetApplicationVersion(Optional ID As Long = 0) As String
+    Public Function GetApplicationVersion(Optional ByRef ID As Long = 0) As String
         GetApplicationVersion = ""
         Dim MyCommand As New OleDbCommand
-        Dim MyReader As OleDbDataReader
+        Dim MyReader As OleDbDataReader = Nothing
         Try
 
             Dim sSql As String = ""
@@ -619,6 +623,7 @@ Module modDatabases
         Finally
             MyCommand.Dispose()
             MyCommand = Nothing
+            If MyReader IsNot Nothing Then MyReader.Close()
             MyReader = Nothing
         End Try
     End Function
@@ -778,6 +783,7 @@ Module modDatabases
 
         Try
             If MyDatabase Is Nothing Then
+                ConnectToDatabase(db)
                 MyDatabase = db
             End If
 
@@ -1042,9 +1048,9 @@ Module modDatabases
 
             sSql = ""
 
-            sSql &= " INSERT INTO tblCompanies "
-            sSql &= "  ([Company_Name], [Unique_Number], [Reference_Number], [Clearview_Name], [Path_Import], [Path_Export] )"
-            sSql &= " VALUES (@Company_Name, @Unique_Number, @Reference_Number, @Clearview_Name, @Path_Import, @Path_Export) "
+            sSql &= " INSERT INTO tblFieldSelector "
+            sSql &= "  ([Field_Name], [English_Description], [French_Description], [Selected] )"
+            sSql &= " VALUES (@Field_Name, @English_Description, @French_Description, @Selected) "
 
             MyCommand = New OleDbCommand(sSql, db)
             MyCommand.Parameters.AddWithValue("@Field_Name", Field_Name)

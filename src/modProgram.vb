@@ -55,7 +55,7 @@ Module modProgram
     Public Function SelectComboItemByValue(ByVal MyComboBox As Object, ByVal sValue As String) As Boolean
         Dim bRes As Boolean = False
         Try
-            For i As Integer = 0 To MyComboBox.Items.Count
+            For i As Integer = 0 To MyComboBox.Items.Count - 1
                 Dim obj As Object = MyComboBox.Items(i)
                 If (obj.Value.ToString.ToUpper = sValue.ToUpper) Then
                     MyComboBox.SelectedIndex = i
@@ -247,6 +247,7 @@ Module modProgram
 
             Next
             Clipboard.SetText(sClip)
+            bRes = True
 
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "CopyListViewToClipBoard", ex.Message, Erl)

@@ -3,6 +3,7 @@ Public Class DatabaseTests
 
     <Fact>
     Public Sub VerifyDatabaseMakesEveryTableWithItsLookupRowsOnce()
+        db = Nothing
         Assert.True(VerifyDatabase())
         Assert.True(IO.File.Exists(Folder & "/data.db"))
         Dim expected As New Dictionary(Of String, String) From {
@@ -55,6 +56,18 @@ Public Class DatabaseTests
         Assert.True(PopulateComboBox(combo, db, "tblSites", "id", "SiteName"))
         Assert.Equal({"Branch"}, combo.Items.Cast(Of Object).Select(Function(i) i.ToString))
         Assert.Equal(lID.ToString, combo.Items(0).Value)
+
+        ' A site that can't be read is not offered for editing, so a save can't blank it.
+        db = Nothing
+        Using dialog As New frmSite
+            Dim pending = WhenShown(Of frmSite)(Sub(f)
+                                                    ConnectToDatabase(db)
+                                                    f.cmdSave.PerformClick()
+                                                End Sub)
+            Assert.False(dialog.LoadTheForm(lID, Nothing))
+            pending.Dispose()
+        End Using
+        Assert.Equal({"Branch|127.0.0.1"}, Query("SELECT SiteName, IpAddress FROM tblSites"))
     End Sub
 
     <Fact>

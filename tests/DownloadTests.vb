@@ -87,6 +87,18 @@ Public Class DownloadTests
     End Sub
 
     <Fact>
+    Public Sub SaveGoesOnPastARowWithNoConnection()
+        IO.File.WriteAllText(Folder & "/cdr_log.txt", "1" & vbLf & "2" & vbLf & "3" & vbLf & "4" & vbLf &
+            LogLine("A", "300", "1", Today, "10:00", "", "DAN") & LogLine("I", "301", "1", Today, "10:05", "E151", "EVE"))
+        Click(Download, "cmdRefresh_Click")
+        gbImportAllDaysByDefault = True
+        WhenShown(Of frmDatePicker)(Sub(f) f.cmdSelect.PerformClick())
+        Click(Download, "cmdSave_Click")
+        Assert.True(Download.ListView1.Visible)
+        Assert.Equal({"300||", "301|E|151"}, Query("SELECT Log_Number, Connection_Code, ExtensionNumber FROM tblCDR_IN ORDER BY ID"))
+    End Sub
+
+    <Fact>
     Public Sub UpdateDownloadsTheInstallerOrCannotReachIt()
         Using main As New frmCallReport
             main.Show()
@@ -98,6 +110,9 @@ Public Class DownloadTests
             downloader = New Downloader_class("http://127.0.0.1:1/FortiCallReport_Install.exe", sTarget, main.ProgressBar1, main.lblStatus, True, False, False)
             Assert.Equal("Cannot Reach URL.", main.lblStatus.Text)
             Assert.False(IO.File.Exists(sTarget))
+
+            downloader = New Downloader_class("http://127.0.0.1:8484/download_cdr/cdr_log", Folder & "\missing\FortiCallReport_Install.exe", main.ProgressBar1, main.lblStatus, True, False, False)
+            Assert.Equal("Download Failed.", main.lblStatus.Text)
         End Using
     End Sub
 End Class

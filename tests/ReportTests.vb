@@ -104,6 +104,19 @@ Public Class ReportTests
         Click(Main, "chkTouchedExtension_Click")
         Assert.Equal(6, Column(2).Length)
         Assert.Equal("None", Main.lblFilters.Text)
+
+        WhenShown(Of Form)(Sub(f) f.CancelButton.PerformClick())
+        Click(Main, "chkTouchedExtension_Click")
+        Assert.False(Main.chkTouchedExtension.Checked)
+        Assert.Equal(6, Column(2).Length)
+    End Sub
+
+    <Fact>
+    Public Sub CallWithCodesMissingFromTheLookupsIsListed()
+        NewCall(SiteA, "Z", "14", "1", Today, "Z124")
+        Click(Main, "cmdRefresh_Click")
+        Assert.Equal({"10", "10", "11", "12", "12", "13", "14"}, Column(2))
+        Assert.Equal({"", "", "124"}, {Column(1)(6), Column(9)(6), Column(10)(6)})
     End Sub
 
     <Fact>

@@ -45,9 +45,9 @@ Public MustInherit Class ProgramTest
     End Sub
 
     ''' <summary>
-    ''' Runs answer on the next modal dialog of type T that shows.
+    ''' Runs answer on the next modal dialog of type T that shows; dispose the timer returned to stop waiting.
     ''' </summary>
-    Protected Shared Sub WhenShown(Of T As Form)(ByVal answer As Action(Of T))
+    Protected Shared Function WhenShown(Of T As Form)(ByVal answer As Action(Of T)) As Timer
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    Dim shown = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal)
@@ -57,7 +57,8 @@ Public MustInherit Class ProgramTest
                                    End If
                                End Sub
         timer.Start()
-    End Sub
+        Return timer
+    End Function
 
     ''' <summary>
     ''' Reads data.db straight from SQLite, one row a string with its fields joined by |.

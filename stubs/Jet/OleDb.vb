@@ -91,6 +91,7 @@ Namespace Global.System.Data.OleDb
     ''' Reads the whole result when the command runs, so no statement stays open on the connection.
     ''' </summary>
     Public Class OleDbDataReader
+        Implements IDisposable
         Private ReadOnly mNames As New List(Of String)
         Private ReadOnly mRows As New List(Of Object())
         Private mRow As Integer = -1
@@ -125,6 +126,14 @@ Namespace Global.System.Data.OleDb
                 Return mRows(mRow)(i)
             End Get
         End Property
+
+        Public Sub Close()
+            mRows.Clear()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Close()
+        End Sub
     End Class
 
     Public Class OleDbDataAdapter
