@@ -106,38 +106,38 @@ Public Class frmDownloadCDR
                     ' A row needs at least ten tab-separated fields; a shorter one throws, the
                     ' Catch ends parsing, and the rows already added stay in the list.
                     Dim linevars() As String = textrow.Split(vbTab)
-                    Dim iType_c As String = linevars(0).Trim
-                    Dim iLog_c As String = linevars(1).Trim
-                    Dim iEvent_c As String = linevars(2).Trim
-                    Dim iDate_c As String = linevars(3).Trim
-                    Dim iDuration_c As String = linevars(4).Trim
-                    Dim iConnection_c As String = linevars(5).Trim
-                    Dim iPhoneNumber_c As String = linevars(6).Trim
-                    Dim iCaller_ID_c As String = linevars(7).Trim
-                    Dim iExt_Num_c As String = linevars(8).Trim
-                    Dim iLine_c As String = linevars(9).Trim
+                    Dim sType_c As String = linevars(0).Trim
+                    Dim sLog_c As String = linevars(1).Trim
+                    Dim sEvent_c As String = linevars(2).Trim
+                    Dim sDate_c As String = linevars(3).Trim
+                    Dim sTime_c As String = linevars(4).Trim
+                    Dim sDuration_c As String = linevars(5).Trim
+                    Dim sConnection_c As String = linevars(6).Trim
+                    Dim sPhoneNumber_c As String = linevars(7).Trim
+                    Dim sCaller_ID_c As String = linevars(8).Trim
+                    Dim sLine_c As String = linevars(9).Trim
                     ' The date field is read as MM/dd/yyyy: characters 0-1 give the month, 3-4 the
                     ' day and 6-9 the year.
-                    Dim iYear As Integer = MakeZeroIfNull(iDate_c.Substring(6, 4), "")
-                    Dim iMonth As Integer = MakeZeroIfNull(iDate_c.Substring(0, 2), "")
-                    Dim iDay As Integer = MakeZeroIfNull(iDate_c.Substring(3, 2), "")
+                    Dim iYear As Integer = MakeZeroIfNull(sDate_c.Substring(6, 4), "")
+                    Dim iMonth As Integer = MakeZeroIfNull(sDate_c.Substring(0, 2), "")
+                    Dim iDay As Integer = MakeZeroIfNull(sDate_c.Substring(3, 2), "")
 
-                    Dim iHour As Integer = MakeZeroIfNull(iDuration_c.Substring(0, 2), "")
-                    Dim iMin As Integer = MakeZeroIfNull(iDuration_c.Substring(3, 2), "")
+                    Dim iHour As Integer = MakeZeroIfNull(sTime_c.Substring(0, 2), "")
+                    Dim iMin As Integer = MakeZeroIfNull(sTime_c.Substring(3, 2), "")
 
                     ' The string is built year first and converted to Date implicitly, then shown
-                    ' at 440 as yyyy-MM-dd HH:mm:ss.
-                    Dim dVisitDate As Date = iYear & "/" & iMonth & "/" & iDay & " " & iHour & ":" & iMin & ":00"
+                    ' as yyyy-MM-dd HH:mm:ss.
+                    Dim dCallTime As Date = iYear & "/" & iMonth & "/" & iDay & " " & iHour & ":" & iMin & ":00"
                     Dim newItemX As New ListViewItem
-                    newItemX.Text = iType_c
-                    newItemX.SubItems.Add(iLog_c)
-                    newItemX.SubItems.Add(iEvent_c)
-                    newItemX.SubItems.Add(Format(dVisitDate, "yyyy-MM-dd HH:mm:ss"))
-                    newItemX.SubItems.Add(iConnection_c)
-                    newItemX.SubItems.Add(iPhoneNumber_c)
-                    newItemX.SubItems.Add(iCaller_ID_c)
-                    newItemX.SubItems.Add(iExt_Num_c)
-                    newItemX.SubItems.Add(iLine_c)
+                    newItemX.Text = sType_c
+                    newItemX.SubItems.Add(sLog_c)
+                    newItemX.SubItems.Add(sEvent_c)
+                    newItemX.SubItems.Add(Format(dCallTime, "yyyy-MM-dd HH:mm:ss"))
+                    newItemX.SubItems.Add(sDuration_c)
+                    newItemX.SubItems.Add(sConnection_c)
+                    newItemX.SubItems.Add(sPhoneNumber_c)
+                    newItemX.SubItems.Add(sCaller_ID_c)
+                    newItemX.SubItems.Add(sLine_c)
                     ListView1.Items.Add(newItemX)
                 End If
             Next
