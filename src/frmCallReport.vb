@@ -131,7 +131,7 @@ Public Class frmCallReport
     End Sub
 
     Private Function LoadTheList() As Boolean
-        Dim bRessult = False
+        Dim bResult = False
         Dim olCmd As New OleDbCommand
         Dim olReader As OleDbDataReader = Nothing
         Cursor = Cursors.WaitCursor
@@ -139,19 +139,19 @@ Public Class frmCallReport
 
             lstCalls.Items.Clear()
 
-            Dim sSQLQery As String = ""
+            Dim sSQLQuery As String = ""
 
-            sSQLQery += " SELECT tblCDR_IN.ID, tblCDR_IN.Date_In, tblCDR_IN.Time_In, tblCDR_IN.Log_Number, tblCDR_IN.Event, "
-            sSQLQery += "        tblTypes.Description AS TypeDescription, tblConnections.Description AS ConnDescription,  "
-            sSQLQery += "        tblCDR_IN.ExtensionNumber, tblCDR_IN.Call_Duration, tblCDR_IN.Phone_Number, tblCDR_IN.Caller_ID, tblCDR_IN.Line "
-            sSQLQery += " FROM (tblCDR_IN LEFT JOIN tblTypes ON tblCDR_IN.Type = tblTypes.Identifier) LEFT JOIN tblConnections ON tblCDR_IN.Connection_Code = tblConnections.Identifier "
+            sSQLQuery += " SELECT tblCDR_IN.ID, tblCDR_IN.Date_In, tblCDR_IN.Time_In, tblCDR_IN.Log_Number, tblCDR_IN.Event, "
+            sSQLQuery += "        tblTypes.Description AS TypeDescription, tblConnections.Description AS ConnDescription,  "
+            sSQLQuery += "        tblCDR_IN.ExtensionNumber, tblCDR_IN.Call_Duration, tblCDR_IN.Phone_Number, tblCDR_IN.Caller_ID, tblCDR_IN.Line "
+            sSQLQuery += " FROM (tblCDR_IN LEFT JOIN tblTypes ON tblCDR_IN.Type = tblTypes.Identifier) LEFT JOIN tblConnections ON tblCDR_IN.Connection_Code = tblConnections.Identifier "
 
-            sSQLQery += " WHERE (((tblCDR_IN.Date_In)>=?) AND ((tblCDR_IN.Date_In)<=?) AND ((tblCDR_IN.tblSites_ID)=" & SelectedSite.ID & ")) "
+            sSQLQuery += " WHERE (((tblCDR_IN.Date_In)>=?) AND ((tblCDR_IN.Date_In)<=?) AND ((tblCDR_IN.tblSites_ID)=" & SelectedSite.ID & ")) "
             ' CountCalls and ColorTheList compare each row with the row before it, so all events
             ' of one log number must sit next to each other. This sort order provides that.
-            sSQLQery += " ORDER BY tblCDR_IN.Date_In, tblCDR_IN.Log_Number, tblCDR_IN.Event; "
+            sSQLQuery += " ORDER BY tblCDR_IN.Date_In, tblCDR_IN.Log_Number, tblCDR_IN.Event; "
 
-            olCmd = New OleDbCommand(sSQLQery, db)
+            olCmd = New OleDbCommand(sSQLQuery, db)
             ' OleDb binds ? placeholders by position and ignores parameter names, so these two
             ' must stay in the same order as the ? marks in the WHERE clause.
             olCmd.Parameters.AddWithValue("@DateFrom", lblFrom.Text)
@@ -205,7 +205,7 @@ Public Class frmCallReport
             Cursor = Cursors.Default
 
         End Try
-        Return bRessult
+        Return bResult
     End Function
 
     Private Sub FilterTheList()
@@ -290,12 +290,12 @@ Public Class frmCallReport
 
     End Sub
 
-    Private Function IsItInMyList(LookFo As String, ByRef CallNumbers As List(Of String)) As Boolean
+    Private Function IsItInMyList(LookFor As String, ByRef CallNumbers As List(Of String)) As Boolean
         Dim bResult = False
         Try
             For Each s As String In CallNumbers
                 ' An exact, case-sensitive comparison.
-                If s = LookFo Then
+                If s = LookFor Then
                     bResult = True
                     Exit For
                 End If

@@ -9,13 +9,13 @@ Module modDatabases
     ''' CreateDatabase.
     ''' </summary>
     Public gsDatabasePath As String = My.Application.Info.DirectoryPath & "\data.db"
-    Public gsTransaltionDatabasePath As String = My.Application.Info.DirectoryPath & "\translation.db"
+    Public gsTranslationDatabasePath As String = My.Application.Info.DirectoryPath & "\translation.db"
     ''' <summary>
     ''' Shared connection, opened on first use by ConnectToDatabase and left open for the module's
     ''' helpers.
     ''' </summary>
     Public db As OleDbConnection
-    Public dbTransaltion As OleDbConnection
+    Public dbTranslation As OleDbConnection
 
     Structure Track_struc
         Dim ID As Long

@@ -11,7 +11,7 @@ Module modErrorReport
     ''' Any failure is caught and returned as False, so this can be called from a Catch block
     ''' without raising again. ERL defaults to 0 when no line number is passed.
     ''' </summary>
-    Public Function WriteToErrorLog(ByVal sModulemName As String _
+    Public Function WriteToErrorLog(ByVal sModuleName As String _
                                   , ByVal sRoutine As String _
                                   , ByVal sText As String _
                                   , Optional ByVal ERL As Long = 0) As Boolean
@@ -19,7 +19,7 @@ Module modErrorReport
         Try
             Dim sEntry = ""
             sEntry &= "Date/Time: " & Format(Now, "yyyy-MM-dd HH:mm:ss") & vbCrLf
-            sEntry &= "Module Name: " & sModulemName & vbCrLf
+            sEntry &= "Module Name: " & sModuleName & vbCrLf
             sEntry &= "Routine: " & sRoutine & vbCrLf
             sEntry &= "Line Number: " & ERL & vbCrLf
             sEntry &= "Message: " & sText & vbCrLf
