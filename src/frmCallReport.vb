@@ -327,8 +327,8 @@ Public Class frmCallReport
                     If rw.SubItems(ListCol.type_).Text = "Outbound" Then iOutCalls += 1
                 End If
 
-                ' Index 2 is ListCol.Log_, so the next row is compared with this row's log number.
-                sLastID = rw.SubItems(2).Text
+                ' The next row is compared with this row's log number.
+                sLastID = rw.SubItems(ListCol.Log_).Text
             Next
 
             lblInBoundCallCount.Text = iInCalls
@@ -365,7 +365,7 @@ Public Class frmCallReport
 
                 rw.BackColor = bAlternate
 
-                sLastID = rw.SubItems(2).Text
+                sLastID = rw.SubItems(ListCol.Log_).Text
             Next
 
         Catch ex As Exception

@@ -89,9 +89,7 @@ Public Class frmDownloadCDR
         Dim bResults As Boolean = False
         Try
             MouseWait(Me)
-            ' TabPages follows the order the pages were added, so index 1 is FormatToImport, not
-            ' CDR_On_Phone.
-            TabControl1.SelectedTab = TabControl1.TabPages(1)
+            TabControl1.SelectedTab = FormatToImport
             Dim sText As String = WebBrowser1.Document.Body.OuterText.ToString()
             ListView1.Items.Clear()
             ListView1.Visible = True
