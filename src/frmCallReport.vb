@@ -63,9 +63,9 @@ Public Class frmCallReport
 
                 SetStatus("Datatabse Verified")
 
-                ' Works out to 1 - N. With N = 7 the start is 6 days before today, so the range
-                ' covers 7 days including today.
-                Dim iStart As Integer = giNumberOfDaysToDisplayAtStartup - giNumberOfDaysToDisplayAtStartup - giNumberOfDaysToDisplayAtStartup + 1
+                ' With 7 days the start is 6 days before today, so the range covers 7 days
+                ' including today.
+                Dim iStart As Integer = 1 - giNumberOfDaysToDisplayAtStartup
                 lblFrom.Text = Format(DateAdd(DateInterval.Day, iStart, Now.Date), "yyyy-MM-dd")
                 lblTo.Text = Format(DateAdd(DateInterval.Day, 0, Now.Date), "yyyy-MM-dd")
 

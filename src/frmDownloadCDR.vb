@@ -176,7 +176,7 @@ Public Class frmDownloadCDR
                 sfDate = Format(CDate(ListView1.Items(0).SubItems(ListCol.Date_e).Text), "yyyy-MM-dd")
             Else
                 ' make date x number of days ago
-                Dim iNumNegative As Integer = (giNumberOfDaysToImportByDefault - giNumberOfDaysToImportByDefault) - giNumberOfDaysToImportByDefault
+                Dim iNumNegative As Integer = -giNumberOfDaysToImportByDefault
                 sfDate = Format(DateAdd(DateInterval.Day, iNumNegative, Now.Date), "yyyy-MM-dd")
             End If
             If frmDatePicker.LoadTheForm(sfDate, Me, Date.MinValue, True, "Import From") Then
