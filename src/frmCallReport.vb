@@ -345,7 +345,7 @@ Public Class frmCallReport
         Try
             ' Starts at White so the first log number flips to LemonChiffon. Log numbers 10, 10,
             ' 11, 12 give LemonChiffon, LemonChiffon, White, LemonChiffon.
-            Dim bAlternate As Color = Color.White
+            Dim clrAlternate As Color = Color.White
             Dim sLastID As String = ""
 
             For Each rw As ListViewItem In lstCalls.Items
@@ -355,15 +355,15 @@ Public Class frmCallReport
                 If sLastID = rw.SubItems(ListCol.Log_).Text Then
                     ' dont count so we do not duplicate
                 Else
-                    If bAlternate = Color.White Then
-                        bAlternate = Color.LemonChiffon
+                    If clrAlternate = Color.White Then
+                        clrAlternate = Color.LemonChiffon
                     Else
-                        bAlternate = Color.White
+                        clrAlternate = Color.White
 
                     End If
                 End If
 
-                rw.BackColor = bAlternate
+                rw.BackColor = clrAlternate
 
                 sLastID = rw.SubItems(ListCol.Log_).Text
             Next
