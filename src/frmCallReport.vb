@@ -573,7 +573,7 @@ Public Class frmCallReport
             ' Spaces are removed so "151, 124" yields "151" and "124". Cancel returns an empty
             ' string, which leaves the filter off.
             If ans.Trim <> "" Then
-                msTouchedExtensions = (ans.Replace(" ", "")).Split(CChar(","))
+                msTouchedExtensions = ans.Replace(" ", "").Split(","c)
                 chkTouchedExtension.Checked = True
             End If
 

@@ -49,7 +49,7 @@ Public Class frmDownloadCDR
         Try
             ' Tag is cleared when navigation starts and set to the URL here, so an empty Tag means
             ' a page is still loading.
-            WebBrowser1.Tag = (WebBrowser1.Url.ToString())
+            WebBrowser1.Tag = WebBrowser1.Url.ToString()
             ' Stops the two-second scroll timer that Navigating started.
             TimerScroll.Enabled = False
             SetStatus("Done")
@@ -90,7 +90,7 @@ Public Class frmDownloadCDR
         Try
             MouseWait(Me)
             TabControl1.SelectedTab = FormatToImport
-            Dim sText As String = WebBrowser1.Document.Body.OuterText.ToString()
+            Dim sText As String = WebBrowser1.Document.Body.OuterText
             ListView1.Items.Clear()
             ListView1.Visible = True
             Dim x As Integer = 0

@@ -43,7 +43,7 @@ Public Class frmSettings
             ' are converted before any global is assigned.
             Dim iDaysToImport As Integer = CInt(txtHowManyDaysToImportByDefault.Text)
             giNumberOfDaysToDisplayAtStartup = CInt(txtNumberOfDaysToDisplayAtStartup.Text)
-            gbImportAllDaysByDefault = CBool(chkImportAllDaysByDefault.Checked)
+            gbImportAllDaysByDefault = chkImportAllDaysByDefault.Checked
             giNumberOfDaysToImportByDefault = iDaysToImport
             SaveProgramSettings()
             mbOK = True

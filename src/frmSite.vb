@@ -44,7 +44,7 @@ Public Class frmSite
             Dim sql = ""
             sql += " SELECT *  "
             sql += " FROM tblSites   "
-            sql += " WHERE ID = " & CStr(ID) & "; "
+            sql += " WHERE ID = " & ID & "; "
 
             oleDbCmd = New OleDbCommand(sql, db)
             oleDbResults = oleDbCmd.ExecuteReader

@@ -177,9 +177,9 @@ Module modProgram
             Dim sGroup As String = "Settings"
             ' A missing key falls back to 2, and non-numeric text becomes 0. If CBool fails on the
             ' next line, the remaining setting keeps its previous value and False is returned.
-            giNumberOfDaysToDisplayAtStartup = CInt(MakeZeroIfNull(ReadIni(sGroup, "NumberOfDaysToDisplayAtStartup", CStr(2))))
-            gbImportAllDaysByDefault = CBool(ReadIni(sGroup, "ImportAllDaysByDefault", CStr(True)))
-            giNumberOfDaysToImportByDefault = CInt(MakeZeroIfNull(ReadIni(sGroup, "NumberOfDaysToImportByDefault", CStr(2))))
+            giNumberOfDaysToDisplayAtStartup = CInt(MakeZeroIfNull(ReadIni(sGroup, "NumberOfDaysToDisplayAtStartup", "2")))
+            gbImportAllDaysByDefault = CBool(ReadIni(sGroup, "ImportAllDaysByDefault", "True"))
+            giNumberOfDaysToImportByDefault = CInt(MakeZeroIfNull(ReadIni(sGroup, "NumberOfDaysToImportByDefault", "2")))
 
             bRes = True
         Catch ex As Exception
