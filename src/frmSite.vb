@@ -48,7 +48,6 @@ Public Class frmSite
 
             oleDbCmd = New OleDbCommand(sql, db)
             oleDbResults = oleDbCmd.ExecuteReader
-            Dim Count = 0
 
             If oleDbResults.HasRows Then
                 ' If several rows match, the last one read fills the fields.

@@ -66,7 +66,6 @@ Module modDataInAndOut
             cmd = New OleDb.OleDbCommand(sSql, db)
             reader = cmd.ExecuteReader()
 
-            Dim cnt As Integer = 0
             If reader.HasRows Then
                 Do While reader.Read()
                     MyStructure.IpAddress = reader("IpAddress").ToString

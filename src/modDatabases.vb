@@ -551,8 +551,6 @@ Module modDatabases
     End Function
     Public Function VerifyApplicationVersion() As Boolean
         VerifyApplicationVersion = False
-        Dim MyCommand As New OleDbCommand
-        Dim MyReader As OleDbDataReader
         Try
 
             ' Schema work runs only when the stored version differs from the assembly version, so
@@ -574,10 +572,6 @@ Module modDatabases
 
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "VerifyApplicationVersion", ex.Message, Erl())
-        Finally
-            MyCommand.Dispose()
-            MyCommand = Nothing
-            MyReader = Nothing
         End Try
 
     End Function
@@ -689,7 +683,6 @@ Module modDatabases
     Public Function CompaniesToDataTable(ByRef dt As DataTable, Optional ID As Long = 0) As Boolean
         CompaniesToDataTable = False
         Dim MyCommand As New OleDbCommand
-        Dim MyReader As OleDbDataReader
         Try
             WriteToLog("Fetching Companies")
             If ConnectToDatabase(db) Then
@@ -719,7 +712,6 @@ Module modDatabases
         Finally
             MyCommand.Dispose()
             MyCommand = Nothing
-            MyReader = Nothing
 
             WriteToLog("Finished Fetching Companies")
 
@@ -733,7 +725,6 @@ Module modDatabases
     Public Function DatabaseTableToDataTable(ByRef dt As DataTable, sTableName As String, Optional ID As Long = -1) As Boolean
         DatabaseTableToDataTable = False
         Dim MyCommand As New OleDbCommand
-        Dim MyReader As OleDbDataReader
         Try
             WriteToLog(msModuleName & "\DatabaseTableToDataTable")
             If ConnectToDatabase(db) Then
@@ -770,7 +761,6 @@ Module modDatabases
         Finally
             MyCommand.Dispose()
             MyCommand = Nothing
-            MyReader = Nothing
         End Try
     End Function
     ''' <summary>

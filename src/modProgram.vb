@@ -217,7 +217,6 @@ Module modProgram
         Dim sClip As String = ""
         Try
             Dim ColCount = MyList.Columns.Count
-            Dim itemCnt As Integer = 0
             For i = 0 To ColCount - 1
                 sClip &= MyList.Columns(i).Text & vbTab
             Next
@@ -260,7 +259,6 @@ Module modProgram
     ''' </summary>
     Public Sub SelectUnselectAllInListView(ByRef MyList As ListView, ByVal bDoSelect As Boolean)
         Try
-            Dim itemCnt As Integer = 0
             For Each item As ListViewItem In MyList.Items
                 item.Selected = bDoSelect
             Next
